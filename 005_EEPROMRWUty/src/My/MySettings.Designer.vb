@@ -45,3 +45,17 @@ Namespace My
         End Property
     End Class
 End Namespace
+
+Namespace My
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()> _
+    Friend Module MySettingsProperty
+
+        Friend ReadOnly Property Settings() As Global.EEPROMRWUty.My.MySettings
+            Get
+                Return Global.EEPROMRWUty.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace
