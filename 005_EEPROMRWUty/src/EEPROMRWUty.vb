@@ -124,10 +124,10 @@ Partial Public Class EEPROMRWUty
         ' READ_DIRラジオボタンが選択された時の動作
         If sender.Checked Then
             fDir = READ_DIR.Checked
-            DATA_LENGTH.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)   ' 白色
+            DATA_LENGTH.BackColor = System.Drawing.SystemColors.Window   ' 白色
             MAX_INPUT.Visible = False
             WriteListView.Enabled = False
-            WriteListView.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)  ' 灰色
+            WriteListView.BackColor = System.Drawing.SystemColors.Control  ' 灰色
         End If
 
     End Sub
@@ -136,10 +136,10 @@ Partial Public Class EEPROMRWUty
         ' WRITEラジオボタンが選択された時の動作
         If sender.Checked Then
             fDir = WRITE_DIR.Checked
-            DATA_LENGTH.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F) ' 灰色
+            DATA_LENGTH.BackColor = System.Drawing.SystemColors.Control ' 灰色
             MAX_INPUT.Visible = True
             WriteListView.Enabled = True
-            WriteListView.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)  ' 白色
+            WriteListView.BackColor = System.Drawing.SystemColors.Window  ' 白色
         End If
     End Sub
 
@@ -150,7 +150,7 @@ Partial Public Class EEPROMRWUty
             TARGET.Enabled = False
             TARGET_HEX.Enabled = False
             TARGET_ADDRESS.Enabled = False
-            TARGET_ADDRESS.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)    ' 灰色
+            TARGET_ADDRESS.BackColor = System.Drawing.SystemColors.Control    ' 灰色
             MAX_INPUT.Text = "SPIライト 最大32バイト"
         End If
 
@@ -163,7 +163,7 @@ Partial Public Class EEPROMRWUty
             TARGET.Enabled = True
             TARGET_HEX.Enabled = True
             TARGET_ADDRESS.Enabled = True
-            TARGET_ADDRESS.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)    ' 白色
+            TARGET_ADDRESS.BackColor = System.Drawing.SystemColors.Window    ' 白色
             MAX_INPUT.Text = "I2Cライト 最大8バイト"
         End If
     End Sub
@@ -313,11 +313,11 @@ Partial Public Class EEPROMRWUty
                 i2cFreq = nFrequency
                 i2cFrequency(i2cFreq)
 
-                ' SPI動作周波数読み込み
+                ' I2C動作周波数読み込み
                 Dim nUnitID As Byte
                 nUnitID = CByte(Val(UnitID.Text))
                 Dim nResult As Integer
-                nResult = AxREXUSB61MK2.Usb61mk2SpiGetFreqEx(nUnitID, nGetFreq, nGetApproFreq)
+                nResult = AxREXUSB61MK2.Usb61mk2I2cGetFreqEx(nUnitID, nGetFreq, nGetApproFreq)
 
                 ' 処理成功時、設定周波数と動作周波数を表示
                 If nResult = 0 Then
