@@ -1036,6 +1036,7 @@ Partial Public Class EEPROMRWUty
                 value(0) = 0
             End Try
             DummyTextBox.Text = String.Format("{0:x}", value(0))
+            DummyTextBox.SelectionStart = DummyTextBox.Text.Length
         End If
 
         s = DummyTextBox.Text

@@ -160,6 +160,13 @@ Public Class EEPROMRWUtyTests
         box.Text = "a5"
         Assert.Equal("A5", grid.Items(1).SubItems(3).Text)
         Assert.False(box.Visible)
+        cell = grid.Items(2).SubItems(4).Bounds
+        click.Invoke(grid, {New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0)})
+        Dim keys As TextBox = CType(box, TextBox)
+        keys.SelectAll()
+        keys.SelectedText = "C"
+        keys.SelectedText = "3"
+        Assert.Equal("C3", grid.Items(2).SubItems(4).Text)
         form.Close()
     End Sub
 
