@@ -29,10 +29,7 @@ namespace AxREXUSB61MK2Lib {
         private const int AT24C02B_PAGE = 8;
         private const int BaseClock = 48000000;
 
-        private int powerState;
         private int deviceMode = RS_DEVMODE_SPI;
-        private short interval;
-        private byte pullup;
         private int spiFreq;
         private int i2cFreq;
         private bool writeEnable;
@@ -56,7 +53,6 @@ namespace AxREXUSB61MK2Lib {
             if (!valid) {
                 return RS_OUT_OF_RANGE;
             }
-            this.powerState = fPowerState;
             return RS_SUCCESS;
         }
 
@@ -75,7 +71,6 @@ namespace AxREXUSB61MK2Lib {
             if (UnitID != 0) {
                 return RS_INIT_ERROR;
             }
-            this.interval = IntervalCnt;
             return RS_SUCCESS;
         }
 
@@ -83,7 +78,6 @@ namespace AxREXUSB61MK2Lib {
             if (UnitID != 0) {
                 return RS_INIT_ERROR;
             }
-            this.pullup = fI2cPullup;
             return RS_SUCCESS;
         }
 
