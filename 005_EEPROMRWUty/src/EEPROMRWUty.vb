@@ -238,7 +238,7 @@ Partial Public Class EEPROMRWUty
                 ' MAX_EDIT_DATA_SIZE / 4 is 8, so an I2C write takes at most 8 bytes and an SPI
                 ' write at most 32. The read direction has no upper check here.
                 If nDataLength > (MAX_EDIT_DATA_SIZE / 4) Then
-                    MsgBox(("AT25080A (I2C EEPROM) の仕様上、\n一度に8バイトを越えるデータを書き込むことはできません。"), , "データ転送長入力エラー")
+                    MsgBox(("AT25080A (I2C EEPROM) の仕様上、" & vbCrLf & "一度に8バイトを越えるデータを書き込むことはできません。"), , "データ転送長入力エラー")
                     Exit Sub
                 End If
             End If
@@ -469,6 +469,10 @@ Partial Public Class EEPROMRWUty
             Call DisplayReadData(nDataLength, iDataBufArry)
             rValue = True
         End If
+        Marshal.FreeCoTaskMem(tDataBufInfo.pDataBuf)
+        Marshal.FreeCoTaskMem(tReplyDataInfo.pDataBuf)
+        Marshal.FreeHGlobal(pNativeStruct)
+        Marshal.FreeHGlobal(pNativeReplyStruct)
 
         iDataBufArry = Nothing
 
@@ -573,6 +577,8 @@ Partial Public Class EEPROMRWUty
         Marshal.Copy(pNativeStruct, iWriteDataInfoArry, 0, nStructSize)
 
         nResult = AxREXUSB61MK2.Usb61mk2I2cWriteMaster(CByte(Val(UnitID.Text)), iWriteDataInfoArry)
+        Marshal.FreeCoTaskMem(tDataBufInfo.pDataBuf)
+        Marshal.FreeHGlobal(pNativeStruct)
 
         If nResult <> 0 Then
             MsgData = "I2C Write Masterに失敗しました。(" & Str(nResult) & ")"
@@ -683,13 +689,17 @@ Partial Public Class EEPROMRWUty
 
             Dim nResult As Object
             nResult = AxREXUSB61MK2.Usb61mk2SpiTransmitMaster(CByte(Val(UnitID.Text)), iDataRequestArry)
+            Marshal.FreeCoTaskMem(tDataRequestInfo.pWriteDataBuf)
+            Marshal.FreeHGlobal(pNativeDataRequestStruct)
 
             If nResult <> 0 Then
                 MsgData = "SPI Transmit Master に失敗しました。(" & Str(nResult) & ")"
                 MsgBox(MsgData, , "usb61mk2_spi_transmit_master() Failure")
+                Marshal.FreeCoTaskMem(tDataRequestInfo.pReadDataBuf)
                 Return rValue
             Else
                 Marshal.Copy(tDataRequestInfo.pReadDataBuf, iDataBufInfoArry, 0, Val(DATA_LENGTH.Text))
+                Marshal.FreeCoTaskMem(tDataRequestInfo.pReadDataBuf)
                 Call DisplayReadData(Val(DATA_LENGTH.Text), iDataBufInfoArry)
             End If
 
@@ -730,6 +740,9 @@ Partial Public Class EEPROMRWUty
 
             Dim nResult As Object
             nResult = AxREXUSB61MK2.Usb61mk2SpiTransmitMaster(CByte(Val(UnitID.Text)), iDataRequestArry)
+            Marshal.FreeCoTaskMem(tDataRequestInfo.pWriteDataBuf)
+            Marshal.FreeCoTaskMem(tDataRequestInfo.pReadDataBuf)
+            Marshal.FreeHGlobal(pNativeDataRequestStruct)
 
             If nResult <> 0 Then
                 MsgData = "SPI Transmit Master に失敗しました。(" & Str(nResult) & ")"
@@ -781,6 +794,9 @@ Partial Public Class EEPROMRWUty
 
                 Dim nResult2 As Object
                 nResult2 = AxREXUSB61MK2.Usb61mk2SpiTransmitMaster(CByte(Val(UnitID.Text)), iDataRequestArry)
+                Marshal.FreeCoTaskMem(tDataRequestInfo.pWriteDataBuf)
+                Marshal.FreeCoTaskMem(tDataRequestInfo.pReadDataBuf)
+                Marshal.FreeHGlobal(pNativeDataRequestStruct)
 
                 If nResult2 <> 0 Then
                     MsgData = "SPI Transmit Master に失敗しました。(" & Str(nResult2) & ")"
@@ -937,6 +953,7 @@ Partial Public Class EEPROMRWUty
         Marshal.Copy(pNativeStruct, iSpiInfoArry, 0, nStructSize)
 
         nResult = AxREXUSB61MK2.Usb61mk2SpiSetFreq(CByte(Val(UnitID.Text)), iSpiInfoArry)
+        Marshal.FreeHGlobal(pNativeStruct)
 
         If nResult <> 0 Then
             MsgData = "SPIバスの周波数設定に失敗しました。(" & Str(nResult) & ")"

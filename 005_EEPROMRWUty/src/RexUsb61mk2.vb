@@ -450,8 +450,8 @@ Public Declare Function usb61mk2_spi_transmit_master Lib "REXUSB61MK2.dll" (ByVa
 Public Declare Function usb61mk2_spi_read_master_config Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByRef SPITransferInfo As RS_SPI_TRANSFER_INFO) As Integer
 Public Declare Function usb61mk2_spi_write_master_config Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByVal fMulti As Byte, ByVal fTransbit As Byte, ByRef SPITransferInfo As RS_SPI_TRANSFER_INFO) As Integer
 Public Declare Function usb61mk2_spi_transmit Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByRef SPITransferInfo As RS_SPI_TRANSFER_INFO) As Integer
-Public Declare Function usb61mk2_spi_transmit_master_fast Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByRef WRENInfo As RS_SPI_TRANSFER_INFO, ByRef SPITransferInfo As RS_SPI_TRANSFER_INFO, ByVal RDSR As Byte, ByVal bit As Byte, ByVal Value As Byte, ByVal dwTime As ULong) As Integer
-Public Declare Function usb61mk2_spi_transmit_master_quad_fast Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByRef WRENInfo As RS_SPI_TRANSFER_INFO, ByRef SPITransferInfo As RS_SPI_TRANSFER_INFO, ByVal RDSR As Byte, ByVal bit As Byte, ByVal Value As Byte, ByVal dwTime As ULong) As Integer
+Public Declare Function usb61mk2_spi_transmit_master_fast Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByRef WRENInfo As RS_SPI_TRANSFER_INFO, ByRef SPITransferInfo As RS_SPI_TRANSFER_INFO, ByVal RDSR As Byte, ByVal bit As Byte, ByVal Value As Byte, ByVal dwTime As UInteger) As Integer
+Public Declare Function usb61mk2_spi_transmit_master_quad_fast Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByRef WRENInfo As RS_SPI_TRANSFER_INFO, ByRef SPITransferInfo As RS_SPI_TRANSFER_INFO, ByVal RDSR As Byte, ByVal bit As Byte, ByVal Value As Byte, ByVal dwTime As UInteger) As Integer
 Public Declare Function usb61mk2_spi_slave_start Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte) As Integer
 Public Declare Function usb61mk2_spi_slave_end Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte) As Integer
 Public Declare Function usb61mk2_spi_read_slave_data Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByVal Channel As Byte, ByVal Offset As Short, ByVal DataLength As Short, ByRef pData As Byte) As Integer
@@ -464,7 +464,7 @@ Public Declare Function usb61mk2_set_reg Lib "REXUSB61MK2.dll" (ByVal UnitID As 
 Public Declare Function usb61mk2_get_reg Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByRef RegInfo As RS_REG_INFO) As Integer
 Public Declare Function usb61mk2_wait_process Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByVal wTime As Short) As Integer
 Public Declare Function usb61mk2_wait_interrupt Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByRef IntInfo As RS_INTERRUPT_INFO) As Integer
-Public Declare Function usb61mk2_wait_readstatus Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByVal RDSR As Byte, ByVal bit As Byte, ByVal Value As Byte, ByVal dwTime As ULong) As Integer
+Public Declare Function usb61mk2_wait_readstatus Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByVal RDSR As Byte, ByVal bit As Byte, ByVal Value As Byte, ByVal dwTime As UInteger) As Integer
 Public Declare Function usb61mk2_reset_code Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByVal WaitTime As Long) As Integer
 Public Declare Function usb61mk2_execute_code Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByRef pData As Byte) As Integer
 Public Declare Function usb61mk2_get_reset_status Lib "REXUSB61MK2.dll" (ByVal UnitID As Byte, ByRef pStatus As Byte) As Integer
