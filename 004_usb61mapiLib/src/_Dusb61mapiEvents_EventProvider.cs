@@ -80,7 +80,19 @@ namespace usb61mapiLib
 
 		public void Dispose() 
 		{
-			Finalize();
+			// Unadvises every listener still attached and releases the connection point, as
+			// removing the last one does.
+			lock(this) 
+			{
+				if (m_ConnectionPoint != null)
+				{
+					foreach (_Dusb61mapiEvents_SinkHelper helper in m_aEventSinkHelpers)
+						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+					Marshal.ReleaseComObject (m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
 			System.GC.SuppressFinalize(this);
 		}
 	}
