@@ -174,7 +174,7 @@ Partial Public Class EEPROMRWUty
     ''' </summary>
     Private Sub EXECUTE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EXECUTE.Click
 
-        Dim fNollom As Boolean
+        Dim fSuccess As Boolean
         Dim nChangeMode As Integer
         Dim nChangePowerOutPut As Integer
         Dim nFrequency As Integer
@@ -206,8 +206,8 @@ Partial Public Class EEPROMRWUty
 
         ' Power is applied before the length checks, so the selected voltage takes effect even
         ' when a check below rejects the request.
-        fNollom = PowerCtrl(nChangePowerOutPut)
-        If Not fNollom Then
+        fSuccess = PowerCtrl(nChangePowerOutPut)
+        If Not fSuccess Then
             Exit Sub
         End If
 
@@ -251,8 +251,8 @@ Partial Public Class EEPROMRWUty
             ' fMode is -1 whenever this runs, so this Case matches only while SPI_MODE is checked.
             ' Otherwise it compares against 0 and falls through to the I2C Case.
             Case SPI_MODE.Checked   ' SPIモードが選択された場合
-                fNollom = ChangeDevMode(RS_SPI_MODE)
-                If Not fNollom Then
+                fSuccess = ChangeDevMode(RS_SPI_MODE)
+                If Not fSuccess Then
                     Exit Sub
                 End If
 
@@ -260,8 +260,8 @@ Partial Public Class EEPROMRWUty
                 nIntervalTime = CLng(Val(INTERVAL_TIME.Text))
                 ' Each helper has already shown its own message box on failure, so the caller only
                 ' exits.
-                fNollom = SetInterval(nIntervalTime)
-                If Not fNollom Then
+                fSuccess = SetInterval(nIntervalTime)
+                If Not fSuccess Then
                     Exit Sub
                 End If
 
@@ -293,15 +293,15 @@ Partial Public Class EEPROMRWUty
                 End If
 
             Case I2C_MODE.Checked   ' I2Cモードが選択された場合
-                fNollom = ChangeDevMode(RS_I2C_MODE)
-                If Not fNollom Then
+                fSuccess = ChangeDevMode(RS_I2C_MODE)
+                If Not fSuccess Then
                     Exit Sub
                 End If
 
                 ' 送信間隔時間設定
                 nIntervalTime = CLng(Val(INTERVAL_TIME.Text))
-                fNollom = SetInterval(nIntervalTime)
-                If Not fNollom Then
+                fSuccess = SetInterval(nIntervalTime)
+                If Not fSuccess Then
                     Exit Sub
                 End If
 
