@@ -48,13 +48,13 @@ Partial Public Class EEPROMRWUty
 
         PowerCtrl(RS_TERMINAL_POWER_MODE.OFF)
 
-        FREQ.Text = CStr(100000)
-        INTERVAL_TIME.Text = CStr(0)
+        FREQ.Text = "100000"
+        INTERVAL_TIME.Text = "0"
         ' TARGET_ADDRESS is parsed as hex, so "50" means 0x50, the value of AT24C02B_I2C_ADDR.
-        TARGET_ADDRESS.Text = CStr(50)
-        EEPROM_ADDRESS.Text = CStr(0)
+        TARGET_ADDRESS.Text = "50"
+        EEPROM_ADDRESS.Text = "0"
         ' DATA_LENGTH is decimal. 256 covers the whole 16 × 16 write grid.
-        DATA_LENGTH.Text = CStr(256)
+        DATA_LENGTH.Text = "256"
 
         ' Checking SPI_MODE raises SPI_MODE_CheckedChanged, which greys out the I2C target address
         ' fields.
@@ -178,8 +178,6 @@ Partial Public Class EEPROMRWUty
         Dim nChangeMode As Integer
         Dim nChangePowerOutPut As Integer
         Dim nFrequency As Integer
-        Dim spiFreq As Integer
-        Dim i2cFreq As Integer
         Dim nIntervalTime As Long
         Dim fDevMode As Integer
         Dim nDataLength As Integer
@@ -267,8 +265,7 @@ Partial Public Class EEPROMRWUty
 
                 ' SPI周波数設定
                 nFrequency = Val(FREQ.Text)
-                spiFreq = nFrequency
-                spiFrequency(spiFreq)
+                spiFrequency(nFrequency)
 
                 Dim nUnitID As Byte
 
@@ -281,8 +278,8 @@ Partial Public Class EEPROMRWUty
 
                 ' 処理成功時、設定周波数と動作周波数を表示
                 If nResult = 0 Then
-                    FREQ.Text = CInt(nGetFreq)
-                    APPROFREQ.Text = CInt(nGetApproFreq)
+                    FREQ.Text = CStr(nGetFreq)
+                    APPROFREQ.Text = CStr(nGetApproFreq)
                 End If
 
                 ' WRITE_DIRが選択されている場合
@@ -310,8 +307,7 @@ Partial Public Class EEPROMRWUty
 
                 ' I2C周波数設定
                 nFrequency = Val(FREQ.Text)
-                i2cFreq = nFrequency
-                i2cFrequency(i2cFreq)
+                i2cFrequency(nFrequency)
 
                 ' I2C動作周波数読み込み
                 Dim nUnitID As Byte
@@ -321,8 +317,8 @@ Partial Public Class EEPROMRWUty
 
                 ' 処理成功時、設定周波数と動作周波数を表示
                 If nResult = 0 Then
-                    FREQ.Text = CInt(nGetFreq)
-                    APPROFREQ.Text = CInt(nGetApproFreq)
+                    FREQ.Text = CStr(nGetFreq)
+                    APPROFREQ.Text = CStr(nGetApproFreq)
                 End If
 
                 ' WRITE_DIRが選択されている場合
