@@ -175,11 +175,9 @@ Partial Public Class EEPROMRWUty
     Private Sub EXECUTE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EXECUTE.Click
 
         Dim fSuccess As Boolean
-        Dim nChangeMode As Integer
         Dim nChangePowerOutPut As Integer
         Dim nFrequency As Integer
         Dim nIntervalTime As Long
-        Dim fDevMode As Integer
         Dim nDataLength As Integer
         Dim nGetFreq As Integer
         Dim nGetApproFreq As Integer
@@ -342,19 +340,12 @@ Partial Public Class EEPROMRWUty
         Dim nEEPROMAddress As Long
         Dim nAdressLength As Short
         Dim nDataLength As Short
-        Dim i As Integer
-        Dim Index As Integer
-        Dim nSubIndex As Integer
 
         Dim tDataBufInfo As New RS_I2C_MASTER_INFO
         Dim iDataBufInfoArry() As Byte
         Dim iDataBufArry() As Byte
         Dim pNativeStruct As IntPtr                 '未管理構造体を格納するためのIntPtr
-        Dim pNativeDeviceAddress As IntPtr          '未管理の配列を格納するためのIntPtr
-        Dim pNativeDataBuffer As IntPtr             '未管理の配列を格納するためのIntPtr
         Dim nStructSize As UInt16                   ' 構造体サイズ
-        Dim nArySize As UInt16                      ' 配列サイズ
-        Dim nCount As UInt16                        ' コピーカウント
 
         rValue = False
 
@@ -421,13 +412,9 @@ Partial Public Class EEPROMRWUty
         Dim tReplyDataInfo As New RS_I2C_MASTER_INFO
 
         Dim iReplyDataInfoArry() As Byte
-        Dim iReplyDataInfoBufArry() As Byte
 
         Dim pNativeReplyStruct As IntPtr               '未管理構造体を格納するためのIntPtr
-        Dim pNativeReplyStructDataBuffer As IntPtr     '未管理の配列構造体を格納するためのIntPtr
         Dim nReplyStructSize As UInt16                 ' 構造体サイズ
-        Dim nReplyArySize As UInt16                    ' 配列サイズ
-        Dim nReplyCount As UInt16                      ' コピーカウント
 
         Dim nResult As Integer
 
@@ -551,16 +538,9 @@ Partial Public Class EEPROMRWUty
         Marshal.Copy(iDataBufInfoArry, 0, tDataBufInfo.pDataBuf, nDataLength)
 
         Dim nStructSize As UInt16              ' 構造体サイズ
-        Dim nArySize As UInt16                 ' 配列サイズ
-        Dim nCount As UInt16                   ' コピーカウント
 
         ' 未管理の構造体を格納するためのIntPtr
         Dim pNativeStruct As IntPtr
-
-        ' 未管理の配列を格納するためのIntPtr
-        Dim pNativeDeviceAddress As IntPtr
-        ' 未管理の配列を格納するためのIntPtr
-        Dim pNativeDataBuffer As IntPtr
 
         ' 構造体をMarsharlで未管理のメモリにコピー
         nStructSize = Marshal.SizeOf(tDataBufInfo)
@@ -1030,7 +1010,6 @@ Partial Public Class EEPROMRWUty
     ''' re-entry caused by setting DummyTextBox.Text inside this handler.
     ''' </summary>
     Private Sub DummyTextBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DummyTextBox.TextChanged
-        Dim i As Byte
         Dim value() As Byte
         ReDim value(2)
 
