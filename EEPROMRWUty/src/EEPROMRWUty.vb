@@ -301,7 +301,7 @@ Partial Public Class EEPROMRWUty
                 End If
 
                 ' I2Cの場合はプルアップを設定する
-                i2cPullup(1)
+                i2cPullup(RexUsb61mk2.RS_I2C_PULLUP_ENABLE)
 
                 ' I2C周波数設定
                 nFrequency = Val(FREQ.Text)
