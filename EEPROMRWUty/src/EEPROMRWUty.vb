@@ -795,21 +795,21 @@ Partial Public Class EEPROMRWUty
         Dim rValue As Object
         Dim nRowIndex As Short
         Dim nIndex As Byte
-        Dim nColumn As Short
+        Dim nFullRows As Short
         Dim nRemainder As Short
         Dim nADDRESS As Short
 
-        nColumn = 0
+        nFullRows = 0
         If DataLength > 15 Then
-            nColumn = DataLength \ 16
+            nFullRows = DataLength \ 16
         End If
         nRemainder = DataLength Mod 16
 
         ReadListView.Items.Clear()
         nRowIndex = 0
         nADDRESS = 0
-        If nColumn > 0 Then
-            For nRowIndex = 0 To nColumn - 1 Step 1
+        If nFullRows > 0 Then
+            For nRowIndex = 0 To nFullRows - 1 Step 1
                 ReadListView.Items.Add(String.Format("{0:X4}", nADDRESS))
                 For nIndex = 0 To 15 Step 1
                     ReadListView.Items(nRowIndex).SubItems.Add(String.Format("{0:X2}", pReadBuf(nADDRESS + nIndex)))
@@ -819,7 +819,7 @@ Partial Public Class EEPROMRWUty
         End If
 
         ' This offset row is always added. With 32 bytes, row 0020 appears with no data. nRowIndex
-        ' equals nColumn here, the index of the new row.
+        ' equals nFullRows here, the index of the new row.
         ReadListView.Items.Add(String.Format("{0:X4}", nADDRESS))
         If nRemainder <> 0 Then
             For nIndex = 0 To nRemainder - 1 Step 1
